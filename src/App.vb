@@ -9,7 +9,7 @@ Public NotInheritable Class App
     Inherits Application
 
     Shared Sub Main()
-        Application.Start(Function(p) New App())
+        Application.Start(Function() New App())
     End Sub
 
     Protected Overrides Sub OnLaunched(e As LaunchActivatedEventArgs)

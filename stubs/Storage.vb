@@ -1,5 +1,5 @@
-' Stand-in for the Windows Runtime's storage API (Windows.Storage), which doesn't run here, on real
-' folders: the documents library is the folder Documents under HOME. Each call returns a finished Task.
+' Stand-in for the Windows Runtime's Windows.Storage on real folders: the documents library is
+' Documents under HOME. Each call returns a finished Task.
 Imports System.IO
 Imports System.Runtime.CompilerServices
 Imports System.Text
@@ -7,8 +7,8 @@ Imports Windows.Storage.Streams
 
 Namespace Windows.Storage
     Public Enum CreationCollisionOption
-        ReplaceExisting = 1
-        OpenIfExists = 3
+        ReplaceExisting
+        OpenIfExists
     End Enum
 
     Public Enum FileAccessMode
@@ -24,20 +24,18 @@ Namespace Windows.Storage
         End Property
     End Class
 
+    ' The folder is created when missing, so CreateFolderAsync opens or creates it (OpenIfExists).
     Public NotInheritable Class StorageFolder
         Private ReadOnly folderPath As String
 
-        ' Creates the folder when missing.
         Friend Sub New(folderPath As String)
             Me.folderPath = Directory.CreateDirectory(folderPath).FullName
         End Sub
 
-        ' The files directly in the folder.
         Public Function GetFilesAsync() As Task(Of IReadOnlyList(Of StorageFile))
             Return Task.FromResult(Of IReadOnlyList(Of StorageFile))(Directory.GetFiles(folderPath).Select(Function(f) New StorageFile(f)).ToList())
         End Function
 
-        ' Opens the subfolder, or creates it: OpenIfExists, the one option the app uses.
         Public Function CreateFolderAsync(desiredName As String, options As CreationCollisionOption) As Task(Of StorageFolder)
             Return Task.FromResult(New StorageFolder(Path.Combine(folderPath, desiredName)))
         End Function
@@ -48,7 +46,7 @@ Namespace Windows.Storage
             Return Task.FromResult(New StorageFile(filePath))
         End Function
 
-        ' A new, empty file in place of any of that name: ReplaceExisting, the one option the app uses.
+        ' ReplaceExisting: the file starts empty.
         Public Function CreateFileAsync(desiredName As String, options As CreationCollisionOption) As Task(Of StorageFile)
             Dim filePath = Path.Combine(folderPath, desiredName)
             File.WriteAllBytes(filePath, {})
@@ -91,6 +89,7 @@ Namespace Windows.Storage.Streams
         Utf16BE
     End Enum
 
+    ' WriteString only buffers; StoreAsync writes the buffer out in UnicodeEncoding.
     Public NotInheritable Class DataWriter
         Private ReadOnly output As Stream
         Private ReadOnly buffer As New StringBuilder
@@ -100,7 +99,6 @@ Namespace Windows.Storage.Streams
             output = outputStream
         End Sub
 
-        ' Only buffers; StoreAsync writes the buffer out.
         Public Sub WriteString(value As String)
             buffer.Append(value)
         End Sub

@@ -39,9 +39,5 @@ Namespace WinRTXamlToolkit.Controls
         Private Sub timer_Tick(sender As Object, e As Object) Handles timer.Tick
             Seconds -= 1
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return $"{MyBase.ToString()} {Seconds} seconds left"
-        End Function
     End Class
 End Namespace

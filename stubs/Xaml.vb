@@ -1,7 +1,5 @@
-' Stand-in for the Windows Runtime XAML host (Windows.UI, Windows.UI.Xaml and below,
-' Windows.ApplicationModel.Activation), which doesn't run here. Application.Start is the host: it
-' launches the app, prints the window as text and taps the element that each line of standard input
-' names. Only what TimeShow calls or MainPage.xaml sets is here.
+' Stand-in for the Windows Runtime XAML host (Windows.UI.Xaml and below), which doesn't run here:
+' Application.Start prints the window as text and taps the element each input line names.
 Imports System.Globalization
 Imports System.IO
 Imports System.Threading
@@ -13,24 +11,14 @@ Imports Windows.UI.Xaml.Media
 Imports Windows.UI.Xaml.Navigation
 
 Namespace Windows.UI
-    Public Structure Color
-        Public A, R, G, B As Byte
-
-        ' The name that Colors gives it, as the host prints it.
-        Public Overrides Function ToString() As String
-            Dim c = Me
-            Dim known = GetType(Colors).GetProperties().FirstOrDefault(Function(p) c.Equals(p.GetValue(Nothing)))
-            Return If(known?.Name, $"#{A:X2}{R:X2}{G:X2}{B:X2}")
-        End Function
-    End Structure
-
-    Public NotInheritable Class Colors
-        Public Shared ReadOnly Property Red As New Color With {.A = 255, .R = 255}
-        Public Shared ReadOnly Property Blue As New Color With {.A = 255, .B = 255}
-        Public Shared ReadOnly Property Green As New Color With {.A = 255, .G = 128}
-        Public Shared ReadOnly Property White As New Color With {.A = 255, .R = 255, .G = 255, .B = 255}
-        Public Shared ReadOnly Property Yellow As New Color With {.A = 255, .R = 255, .G = 255}
-    End Class
+    ' The five colours that TimeShow names; nothing renders them here.
+    Public Enum Colors
+        Red
+        Blue
+        Green
+        White
+        Yellow
+    End Enum
 End Namespace
 
 Namespace Windows.ApplicationModel.Activation
@@ -39,11 +27,7 @@ Namespace Windows.ApplicationModel.Activation
 End Namespace
 
 Namespace Windows.UI.Xaml
-    Public Delegate Sub ApplicationInitializationCallback(p As ApplicationInitializationCallbackParams)
     Public Delegate Sub RoutedEventHandler(sender As Object, e As RoutedEventArgs)
-
-    Public Class ApplicationInitializationCallbackParams
-    End Class
 
     Public Class RoutedEventArgs
     End Class
@@ -54,28 +38,19 @@ Namespace Windows.UI.Xaml
     End Enum
 
     Public Class Application
-        Public Shared Property Current As Application
-
-        Public Sub New()
-            Current = Me
-        End Sub
-
         Protected Overridable Sub OnLaunched(args As LaunchActivatedEventArgs)
         End Sub
 
-        ' The host: launches the app that callback creates, then reads standard input to its end. A
-        ' line taps the shown element of that x:Name; the window's named elements are printed at the
-        ' start and after each line.
-        Public Shared Sub Start(callback As ApplicationInitializationCallback)
+        ' Launches the app that callback creates; then each line of standard input taps the shown
+        ' element of that x:Name, and the named elements shown are printed.
+        Public Shared Sub Start(callback As Func(Of Application))
+            Dim line = ""
             SyncLock DispatcherTimer.Gate
-                callback(New ApplicationInitializationCallbackParams)
-                Current.OnLaunched(New LaunchActivatedEventArgs)
-                Print()
+                callback().OnLaunched(New LaunchActivatedEventArgs)
             End SyncLock
-            Dim line = Console.ReadLine()
             Do Until line Is Nothing
                 SyncLock DispatcherTimer.Gate
-                    Dim element = Shown().FirstOrDefault(Function(e) e.Name = line)
+                    Dim element = Shown().FirstOrDefault(Function(e) String.Equals(e.Name, line))
                     If element IsNot Nothing Then
                         element.Tap()
                     ElseIf line <> "" Then
@@ -92,7 +67,15 @@ Namespace Windows.UI.Xaml
         End Function
 
         Private Shared Sub Print()
-            Console.WriteLine(String.Join(Environment.NewLine, Shown().Where(Function(e) e.Name IsNot Nothing)) & Environment.NewLine)
+            For Each element In Shown().Where(Function(e) e.Name IsNot Nothing)
+                Dim line = element.Name
+                For Each name In {"Text", "Content", "Foreground", "Seconds"}
+                    Dim value = element.GetType().GetProperty(name)?.GetValue(element)
+                    If value IsNot Nothing Then line &= $" {name}: {value}"
+                Next
+                Console.WriteLine(line)
+            Next
+            Console.WriteLine()
         End Sub
 
         ' Builds the elements of the component's .xaml, which lies beside the program, into it.
@@ -100,8 +83,8 @@ Namespace Windows.UI.Xaml
             Build(XElement.Load(Path.Combine(AppContext.BaseDirectory, resourceLocator.AbsolutePath.TrimStart("/"c))), component)
         End Sub
 
-        ' Sets each attribute of xaml as the property of that name on target, created from the
-        ' element's name when not given, and adds each child element to its Children or Content.
+        ' Sets each attribute as a property of target, created from the element's name when not given,
+        ' and makes each child element its Content or one of its Children.
         Private Shared Function Build(xaml As XElement, Optional target As Object = Nothing) As Object
             Dim ns = xaml.Name.NamespaceName
             Dim typeName = If(ns.StartsWith("using:"), ns.Substring(6), "Windows.UI.Xaml.Controls") & "." & xaml.Name.LocalName
@@ -140,7 +123,7 @@ Namespace Windows.UI.Xaml
         Friend Overridable Sub Tap()
         End Sub
 
-        ' This element and all inside it; shownOnly leaves out what is collapsed or sits in a collapsed one.
+        ' This element and those inside it; shownOnly leaves out the collapsed ones and their insides.
         Friend Iterator Function Walk(shownOnly As Boolean) As IEnumerable(Of UIElement)
             If shownOnly AndAlso Visibility = Visibility.Collapsed Then Return
             Yield Me
@@ -159,16 +142,10 @@ Namespace Windows.UI.Xaml
         Public Function FindName(name As String) As Object
             Return Walk(False).OfType(Of FrameworkElement)().FirstOrDefault(Function(e) e.Name = name)
         End Function
-
-        ' The element as the host prints it.
-        Public Overrides Function ToString() As String
-            Return $"{Me.GetType().Name} {Name}".Trim()
-        End Function
     End Class
 
     Public Class DispatcherTimer
-        ' Held by the host while it handles a line and by each tick, so that, as on a UI thread, one
-        ' thing at a time touches the elements.
+        ' Held by the host and each tick, so that one thing at a time touches the elements.
         Friend Shared ReadOnly Gate As New Object
         Private ReadOnly timer As New Timer(AddressOf Raise)
         Private enabled As Boolean
@@ -211,10 +188,6 @@ Namespace Windows.UI.Xaml.Controls
         Inherits FrameworkElement
         Public Property Text As String
         Public Property Foreground As Brush
-
-        Public Overrides Function ToString() As String
-            Return $"{MyBase.ToString()} ""{Text}"" foreground {If(Foreground?.ToString(), "default")}"
-        End Function
     End Class
 
     Public Class ContentControl
@@ -223,10 +196,6 @@ Namespace Windows.UI.Xaml.Controls
 
         Friend Overrides Function Inner() As IEnumerable(Of UIElement)
             Return {Content}.OfType(Of UIElement)()
-        End Function
-
-        Public Overrides Function ToString() As String
-            Return MyBase.ToString() & If(TypeOf Content Is String, $" ""{Content}""", "")
         End Function
     End Class
 
@@ -241,21 +210,10 @@ Namespace Windows.UI.Xaml.Controls
 
     Public Class RadioButton
         Inherits ContentControl
-        Private checkedValue As Boolean?
         Public Event Checked As RoutedEventHandler
 
-        Public Property IsChecked As Boolean?
-            Get
-                Return checkedValue
-            End Get
-            Set(value As Boolean?)
-                checkedValue = value
-                If value Then RaiseEvent Checked(Me, New RoutedEventArgs)
-            End Set
-        End Property
-
         Friend Overrides Sub Tap()
-            IsChecked = True
+            RaiseEvent Checked(Me, New RoutedEventArgs)
         End Sub
     End Class
 
@@ -272,7 +230,6 @@ Namespace Windows.UI.Xaml.Controls
     Public Class Frame
         Inherits ContentControl
 
-        ' Leaves the page shown, then creates one of sourcePageType, shows it and tells it so.
         Public Function Navigate(sourcePageType As Type) As Boolean
             TryCast(Content, Page)?.OnNavigatedFrom(New NavigationEventArgs)
             Dim shown As Page = Activator.CreateInstance(sourcePageType)
@@ -302,9 +259,9 @@ Namespace Windows.UI.Xaml.Media
 
     Public Class SolidColorBrush
         Inherits Brush
-        Public Property Color As Color
+        Public ReadOnly Property Color As Colors
 
-        Public Sub New(color As Color)
+        Public Sub New(color As Colors)
             Me.Color = color
         End Sub
 

@@ -29,7 +29,7 @@ Public Class MainPageTests
     <Fact>
     Public Sub StartShowsThePage()
         Dim output = Run()
-        Assert.Contains("Button settingButton ""Settings""", output)
+        Assert.Contains("settingButton Content: Settings", output)
         Assert.DoesNotContain("StackPanel1", output)
     End Sub
 End Class
