@@ -25,29 +25,29 @@ Public NotInheritable Class MainPage
         MyBase.OnNavigatedFrom(e)
     End Sub
 
-    Private Sub settingButton_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub settingButton_Click(sender As Object, e As RoutedEventArgs) Handles settingButton.Click
         ' The panel is hidden again only by saveButton_Click.
         StackPanel1.Visibility = Windows.UI.Xaml.Visibility.Visible
     End Sub
 
-    Private Sub redRadioButton_Checked(sender As Object, e As RoutedEventArgs)
+    Private Sub redRadioButton_Checked(sender As Object, e As RoutedEventArgs) Handles redRadioButton.Checked
         CascadingTextBlock1.Foreground = New SolidColorBrush(Windows.UI.Colors.Red)
         myColorInfo = "Red"
     End Sub
 
-    Private Sub blueRadioButton_Checked(sender As Object, e As RoutedEventArgs)
+    Private Sub blueRadioButton_Checked(sender As Object, e As RoutedEventArgs) Handles blueRadioButton.Checked
         CascadingTextBlock1.Foreground = New SolidColorBrush(Windows.UI.Colors.Blue)
         myColorInfo = "Blue"
     End Sub
-    Private Sub greenRadioButton_Checked(sender As Object, e As RoutedEventArgs)
+    Private Sub greenRadioButton_Checked(sender As Object, e As RoutedEventArgs) Handles greenRadioButton.Checked
         CascadingTextBlock1.Foreground = New SolidColorBrush(Windows.UI.Colors.Green)
         myColorInfo = "Green"
     End Sub
-    Private Sub whiteRadioButton_Checked(sender As Object, e As RoutedEventArgs)
+    Private Sub whiteRadioButton_Checked(sender As Object, e As RoutedEventArgs) Handles whiteRadioButton.Checked
         CascadingTextBlock1.Foreground = New SolidColorBrush(Windows.UI.Colors.White)
         myColorInfo = "White"
     End Sub
-    Private Sub goldRadioButton_Checked(sender As Object, e As RoutedEventArgs)
+    Private Sub goldRadioButton_Checked(sender As Object, e As RoutedEventArgs) Handles goldRadioButton.Checked
         CascadingTextBlock1.Foreground = New SolidColorBrush(Windows.UI.Colors.Yellow)
         ' The gold button maps to Yellow, and the stored name must match the "Yellow" check in
         ' OnNavigatedTo.
@@ -84,24 +84,24 @@ Public NotInheritable Class MainPage
 
         myFolder = Await folder.CreateFolderAsync("XML", CreationCollisionOption.OpenIfExists)
 
-        myStorageFile = Await myFolder.GetFileAsync("myColor.xml")
+        ' A missing Color element makes Element return Nothing, so .Value throws into the
+        ' empty Catch and the default foreground stays. So does a missing myColor.xml, which
+        ' GetFileAsync throws for.
+        Try
+            'Check to see if existing setting file is present
+            myStorageFile = Await myFolder.GetFileAsync("myColor.xml")
 
-        ' choose and open the file to be read
-        For Each item In files
-            If item Is myStorageFile Then
-                myFile = item.Name
-            End If
-        Next
+            ' choose and open the file to be read
+            For Each item In files
+                If item Is myStorageFile Then
+                    myFile = item.Name
+                End If
+            Next
 
-        myStream = Await myStorageFile.OpenAsync(FileAccessMode.Read)
+            myStream = Await myStorageFile.OpenAsync(FileAccessMode.Read)
 
-        Using myStreadreader As New StreamReader(myStream.AsStreamForRead)
-            result = myStreadreader.ReadToEnd()
-
-            ' A missing Color element makes Element return Nothing, so .Value throws into the
-            ' empty Catch and the default foreground stays.
-            Try
-                'Check to see if existing setting file is present
+            Using myStreadreader As New StreamReader(myStream.AsStreamForRead)
+                result = myStreadreader.ReadToEnd()
                 XMLvalues = XElement.Parse(result)
                 myTimer.Interval = TimeSpan.FromSeconds(1)
                 myTimer.Start()
@@ -141,15 +141,13 @@ Public NotInheritable Class MainPage
                     myColorInfo = "Yellow"
                 End If
 
-            Catch
-            End Try
-
-
-        End Using
+            End Using
+        Catch
+        End Try
 
     End Sub
 
-    Private Async Sub saveButton_Click(sender As Object, e As RoutedEventArgs)
+    Private Async Sub saveButton_Click(sender As Object, e As RoutedEventArgs) Handles saveButton.Click
         Dim XMLvalues As XElement
         Dim valuesString As String
 
