@@ -1,6 +1,5 @@
 ' Stand-in for the Windows Runtime XAML host (Windows.UI.Xaml and below), which doesn't run here:
 ' Application.Start prints the window as text and taps the element each input line names.
-Imports System.Globalization
 Imports System.IO
 Imports System.Threading
 Imports System.Xml.Linq
@@ -93,7 +92,7 @@ Namespace Windows.UI.Xaml
             End If
             For Each attribute In xaml.Attributes().Where(Function(a) Not a.IsNamespaceDeclaration AndAlso a.Name.LocalName <> "Class")
                 Dim p = target.GetType().GetProperty(attribute.Name.LocalName)
-                p.SetValue(target, If(p.PropertyType.IsEnum, [Enum].Parse(p.PropertyType, attribute.Value), Convert.ChangeType(attribute.Value, p.PropertyType, CultureInfo.InvariantCulture)))
+                p.SetValue(target, If(p.PropertyType.IsEnum, [Enum].Parse(p.PropertyType, attribute.Value), Convert.ChangeType(attribute.Value, p.PropertyType)))
             Next
             For Each child In xaml.Elements()
                 If TypeOf target Is Panel Then target.Children.Add(Build(child)) Else target.Content = Build(child)
