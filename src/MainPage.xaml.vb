@@ -74,15 +74,15 @@ Public NotInheritable Class MainPage
         ' GetParentFolder 
         folder = KnownFolders.DocumentsLibrary
 
-        ' Read content of the documents folder
-        files = Await folder.GetFilesAsync()
+        myFolder = Await folder.CreateFolderAsync("XML", CreationCollisionOption.OpenIfExists)
 
-        ' Get out if there are no files in the document folder
+        ' Read content of the XML folder
+        files = Await myFolder.GetFilesAsync()
+
+        ' Get out if there are no files in the XML folder
         If files.Count = 0 Then
             Exit Sub
         End If
-
-        myFolder = Await folder.CreateFolderAsync("XML", CreationCollisionOption.OpenIfExists)
 
         ' A missing Color element makes Element return Nothing, so .Value throws into the
         ' empty Catch and the default foreground stays. So does a missing myColor.xml, which

@@ -27,12 +27,12 @@ Public Class MainPageTests
         Return output.ToString()
     End Function
 
-    ' Lays out Documents anew: a file directly in it when withFile, and XML\myColor.xml holding setting.
+    ' Lays out Documents anew with no file directly in it: a file in XML when withFile, and XML\myColor.xml holding setting.
     Private Sub Documents(withFile As Boolean, Optional setting As String = Nothing)
         Dim folder = Path.Combine(home, "Documents")
         If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Directory.CreateDirectory(Path.Combine(folder, "XML"))
-        If withFile Then File.WriteAllText(Path.Combine(folder, "notes.txt"), "")
+        If withFile Then File.WriteAllText(Path.Combine(folder, "XML", "notes.txt"), "")
         If setting IsNot Nothing Then File.WriteAllText(Path.Combine(folder, "XML", "myColor.xml"), setting)
     End Sub
 
@@ -104,8 +104,8 @@ Public Class MainPageTests
 
     <Fact>
     Public Sub MissingSettingsKeepTheDefaults()
-        ' No file directly in Documents: nothing is read and no clock runs.
-        Documents(False, "<ColorInfo><Color>Blue</Color></ColorInfo>")
+        ' No file in XML: nothing is read and no clock runs.
+        Documents(False)
         Run()
         Assert.Null(Colour())
         Assert.False(SpinWait.SpinUntil(Function() Find("CascadingTextBlock1").Text IsNot Nothing, 1500))
