@@ -108,11 +108,11 @@ Public NotInheritable Class MainPage
                 ' DispatcherTimer raises Tick on the UI thread, so the text block can be updated
                 ' directly; each tick shows DateTime.Now in the current culture format and replays
                 ' the cascade.
-                AddHandler myTimer.Tick, Sub() Call Sub()
-                                                        CascadingTextBlock1.AnimateOnLoaded = True
-                                                        CascadingTextBlock1.Text = DateTime.Now.ToString
-                                                        CascadingTextBlock1.BeginCascadingTransitionAsync()
-                                                    End Sub.Invoke()
+                AddHandler myTimer.Tick, Sub()
+                                             CascadingTextBlock1.AnimateOnLoaded = True
+                                             CascadingTextBlock1.Text = DateTime.Now.ToString
+                                             CascadingTextBlock1.BeginCascadingTransitionAsync()
+                                         End Sub
 
                 ' Comparison is case-sensitive, and a name other than these five leaves the
                 ' foreground unchanged.
