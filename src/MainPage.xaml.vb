@@ -155,7 +155,7 @@ Public NotInheritable Class MainPage
         XMLvalues = <ColorInfo><Color><%= myColorInfo %></Color></ColorInfo>
         ' With no colour picked, the Color element is written empty and matches none of the names
         ' on load.
-        valuesString = XElement.Parse(XMLvalues.ToString()).ToString
+        valuesString = XMLvalues.ToString()
 
         ' Create new file with values saved
         Dim sf As StorageFolder = Await KnownFolders.DocumentsLibrary.CreateFolderAsync("XML", CreationCollisionOption.OpenIfExists)
