@@ -89,7 +89,7 @@ Public NotInheritable Class MainPage
         ' GetFileAsync throws for.
         Try
             'Check to see if existing setting file is present
-            myStorageFile = Await myFolder.GetFileAsync("myColor.xml")
+            myStorageFile = Await myFolder.GetFileAsync(fileNameTobeRead)
 
             ' choose and open the file to be read
             For Each item In files
