@@ -100,8 +100,8 @@ Public NotInheritable Class MainPage
 
             myStream = Await myStorageFile.OpenAsync(FileAccessMode.Read)
 
-            Using myStreadreader As New StreamReader(myStream.AsStreamForRead)
-                result = myStreadreader.ReadToEnd()
+            Using myStreamReader As New StreamReader(myStream.AsStreamForRead)
+                result = myStreamReader.ReadToEnd()
                 XMLvalues = XElement.Parse(result)
                 myTimer.Interval = TimeSpan.FromSeconds(1)
                 myTimer.Start()
